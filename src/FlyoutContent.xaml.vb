@@ -1,0 +1,6 @@
+''' <summary>
+''' Interaction logic for FlyoutContent.xaml
+''' </summary>
+Public Class FlyoutContent
+
+End Class
