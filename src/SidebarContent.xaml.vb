@@ -63,7 +63,8 @@ Public Class SidebarContent
         Dim saveFileLocation As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows\CurrentVersion\explorer\Shell Folders", "Common AppData", "nuffing"))
 
         If Microsoft.VisualBasic.FileIO.FileSystem.FileExists(saveFileLocation & "\SidebarListTileShortcuts.ini") Then
-            Dim r As New StreamReader(saveFileLocation & "\SidebarListTileShortcuts.ini")
+            ' Read from a copy in memory: dropping an entry saves, and Save rewrites this file.
+            Dim r As New StreamReader(New MemoryStream(File.ReadAllBytes(saveFileLocation & "\SidebarListTileShortcuts.ini")))
 
             While Not r.EndOfStream
                 Dim CurrentShortcutFile As String = r.ReadLine
