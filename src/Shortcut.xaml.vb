@@ -25,6 +25,8 @@ Public Class Shortcut
                 Dim bitmap As System.Drawing.Bitmap = i.ToBitmap()
                 Dim ms As New MemoryStream()
                 bitmap.Save(ms, ImageFormat.Png)
+                bitmap.Dispose()
+                i.Dispose()
                 ' Rewind so the decoder reads the PNG from its first byte.
                 ms.Seek(0, SeekOrigin.Begin)
 
