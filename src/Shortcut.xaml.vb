@@ -62,6 +62,7 @@ Public Class Shortcut
                 Process.Start(MyFile)
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 End Class
